@@ -120,11 +120,14 @@ Public Class Form1
                                 ' And binds tighter than Or, so this is reached on an exact name
                                 ' without Joker, or on a prefix with Joker. Case is ignored on
                                 ' both sides, so "bericht" matches "Bericht1.doc".
-                                Lst.Items.Add(Folder & FolderCount)
                                 Zeile = Zeile + Folder & FolderCount + vbNewLine
-                                'Testausgabe
-                                txt.Text = Folder & FolderCount
-                                txt.Refresh()
+                                'Treffer und Testausgabe über den UI-Thread anzeigen
+                                Dim Treffer As String = Folder & FolderCount
+                                Me.Invoke(Sub()
+                                              Lst.Items.Add(Treffer)
+                                              txt.Text = Treffer
+                                              txt.Refresh()
+                                          End Sub)
                             End If
                         End If 'GetAttr = vbDirectory
                     End If 'Foldercont <> . <> ..
@@ -172,8 +175,8 @@ Public Class Form1
             ' is C (67).
             i = i + 1
 
-            'Codes für Laufwerke abarbeiten
-            txt.Text = "Laufwerk " & Chr(i) & " wird durchsucht ..."
+            'Codes für Laufwerke abarbeiten, Anzeige über den UI-Thread
+            Me.Invoke(Sub() txt.Text = "Laufwerk " & Chr(i) & " wird durchsucht ...")
             ' Stoppen sets WorkerSupportsCancellation, and that flag is the stop signal. It is
             ' checked once per drive, while blSuccess stops the current drive.
             If bw.WorkerSupportsCancellation = False Then
