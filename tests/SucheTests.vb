@@ -11,7 +11,7 @@ Public Class SucheTests
 
     Public Sub New()
         For Each Datei In {"C:/Bericht1.doc.bak", "C:/Daten/Bericht1.doc", "C:/Daten/Monatsbericht.doc",
-                           "C:/Daten/Alt/Bericht2.doc", "D:/Bericht3.txt", "D:/Notiz.txt"}
+                           "C:/Daten/Alt/Bericht2.doc", "D:/Bericht3.txt"}
             Anlegen(Datei)
         Next
         Environment.CurrentDirectory = Ordner
