@@ -73,7 +73,7 @@ Public Class Form1
 
         Try
             With frm
-                'bei Fehlern oder wenn Suche abgebrochen wurde
+                'wenn die Suche abgebrochen wurde,
                 'wird die rekursive Suche beendet, um das
                 'Ende des Programmes nicht zu gefährden
                 '------------------------------------------------
@@ -140,9 +140,7 @@ Public Class Form1
                 Next i
             End With
         Catch ex As Exception
-            ' Any error, such as a denied folder, sets blSuccess to False. Every remaining call
-            ' then returns at once until the next drive resets it.
-            blSuccess = False
+            'ein Fehler, etwa ein gesperrter Ordner, übergeht nur diesen Ordner
         End Try
     End Sub
 
@@ -180,7 +178,7 @@ Public Class Form1
             ' Stoppen sets WorkerSupportsCancellation, and that flag is the stop signal. It is
             ' checked once per drive, while blSuccess stops the current drive.
             If bw.WorkerSupportsCancellation = False Then
-                ' Resetting per drive means an error only ends the rest of its own drive.
+                'vor jedem Laufwerk setzen, nur Stoppen nimmt es zurück
                 blSuccess = True
                 GetFilePath(Me, Chr(i) & ":\", Datei)
                 If i = 91 Then
@@ -203,6 +201,8 @@ Public Class Form1
         Dim i As Integer
         Dim Kopie As String
         Datei = txt.Text
+        'Joker eines früheren Versuchs zurücksetzen
+        Joker = False
 
         If Datei.EndsWith("*") Then
             ' Replace removes every asterisk, so "bericht*" becomes "bericht".

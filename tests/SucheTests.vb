@@ -35,10 +35,15 @@ Public Class SucheTests
     End Sub
 
     'startet die Suche wie ein Klick auf Starten und wartet, bis die Ergebnisliste erscheint
-    Private Function Suchen(ByVal Name As String, Optional ByVal Abbrechen As Boolean = False) As Form1
+    Private Function Suchen(ByVal Name As String, Optional ByVal Abbrechen As Boolean = False, Optional ByVal Vorher As String = "") As Form1
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         Dim frm As New Form1
         frm.Show()
+        'ein früherer Versuch im selben Fenster, etwa mit Eingabefehler
+        If Vorher <> "" Then
+            frm.txt.Text = Vorher
+            frm.Button.PerformClick()
+        End If
         frm.txt.Text = Name
         frm.Button.PerformClick()
         If Abbrechen Then frm.Stoppen.PerformClick()
@@ -52,8 +57,8 @@ Public Class SucheTests
     End Function
 
     <Fact>
-    Public Sub Genauer_Name_in_anderer_Schreibweise_und_Esc()
-        Dim frm = Suchen("BERICHT1.DOC")
+    Public Sub Genauer_Name_in_anderer_Schreibweise_nach_Eingabefehler_und_Esc()
+        Dim frm = Suchen("BERICHT1.DOC", Vorher:="*")
         Assert.Equal({"C:\Daten\Bericht1.doc"}, frm.Lst.Items.Cast(Of String)())
         Assert.Equal(AGO & "1", frm.LblGefunden.Text)
         Taste(frm.Lst, ChrW(27))
@@ -71,6 +76,18 @@ Public Class SucheTests
         Assert.True(frm.IsDisposed)
         Assert.Equal("C:\Daten\Alt\Bericht2.doc", Clipboard.GetText())
         Assert.Equal("C:\Daten\Alt\Bericht2.doc", IO.File.ReadAllText(Ablage))
+    End Sub
+
+    <Fact>
+    Public Sub Fehler_in_einem_Ordner_uebergeht_nur_diesen()
+        'GetAttr scheitert hier an einem Namen mit ?; die Ordner kommen in beliebiger Reihenfolge
+        For i = 1 To 3
+            Anlegen("C:/Fehler" & i & "/Was?.txt")
+            Anlegen("C:/Ordner" & i & "/Ziel.txt")
+        Next
+        Dim frm = Suchen("Ziel.txt")
+        Assert.Equal(AGO & "3", frm.LblGefunden.Text)
+        frm.Close()
     End Sub
 
     <Fact>
