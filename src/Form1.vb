@@ -63,7 +63,7 @@ Public Class Form1
 
     Private Sub GetFilePath(ByRef frm As Form, ByRef Folder As String, ByRef Filename As String)
 
-        Dim FolderCount As String
+        Dim Eintrag As String
         'Counter zum Speichern der rekursiven Verzeichnishierarchie
         Dim FolderCounter As Long
         'Counter für die Forschleife in der rekursiven Verzeichnishierarchie
@@ -89,40 +89,40 @@ Public Class Form1
                 'Dateifilter setzen
                 '-----------------------
                 'hier wird kein Filtername angegeben sondern der erste Eintrag ausgegeben
-                FolderCount = Dir(Folder & "*.*", _
+                Eintrag = Dir(Folder & "*.*", _
                     vbReadOnly + vbHidden + vbVolume + vbDirectory)
                 ' Dir() with no argument continues the one listing Dir keeps open, so a nested
                 ' call would replace it. Subfolders are therefore only collected here and searched
                 ' after this loop ends.
-                Do Until FolderCount = ""
+                Do Until Eintrag = ""
                     ' Skipping . and .. keeps the search from entering the same or the parent
                     ' folder again.
-                    If FolderCount <> "." And FolderCount <> ".." Then
+                    If Eintrag <> "." And Eintrag <> ".." Then
                         ' Dateiattribute in den Variablen für die dritte
                         ' und vierte systemeigene Datei überprüfen
                         ' (erste und zweite sind immer . und ..)
-                        If (GetAttr(Folder & FolderCount) _
+                        If (GetAttr(Folder & Eintrag) _
                         And vbDirectory) = vbDirectory Then
                             'Rekursion eine Ebene tiefer und Eintrag in Array vornehmen
                             FolderCounter = FolderCounter + 1
                             ' The array starts with 1025 slots, and slot 0 stays unused. When it
                             ' is full it doubles, so subfolder 1025 grows it to indexes 0 to 2050.
                             If FolderCounter > UBound(FolderArray) Then ReDim Preserve FolderArray(FolderCounter * 2)
-                            FolderArray(FolderCounter) = Folder & FolderCount
+                            FolderArray(FolderCounter) = Folder & Eintrag
                         Else
                             'Rekursion beendet, also Dateinamensuche starten
                             'entweder entspricht der eingegebene Dateiname genau dem gefundenen
                             'oder nur dem Anfang des Dateinamens entsprechend
-                            If LCase$(FolderCount) = LCase$(Filename) And Joker = False _
-                                Or LCase$(FolderCount).StartsWith(LCase$(Filename)) And Joker = True Then
+                            If LCase$(Eintrag) = LCase$(Filename) And Joker = False _
+                                Or LCase$(Eintrag).StartsWith(LCase$(Filename)) And Joker = True Then
                                 'Anzahl der gefundenen Ordner
                                 GefundeneOrdnerAnzahl = GefundeneOrdnerAnzahl + 1
                                 ' And binds tighter than Or, so this is reached on an exact name
                                 ' without Joker, or on a prefix with Joker. Case is ignored on
                                 ' both sides, so "bericht" matches "Bericht1.doc".
-                                Zeile = Zeile + Folder & FolderCount + vbNewLine
+                                Zeile = Zeile + Folder & Eintrag + vbNewLine
                                 'Treffer und Testausgabe über den UI-Thread anzeigen
-                                Dim Treffer As String = Folder & FolderCount
+                                Dim Treffer As String = Folder & Eintrag
                                 Me.Invoke(Sub()
                                               Lst.Items.Add(Treffer)
                                               txt.Text = Treffer
@@ -130,8 +130,8 @@ Public Class Form1
                                           End Sub)
                             End If
                         End If 'GetAttr = vbDirectory
-                    End If 'Foldercont <> . <> ..
-                    FolderCount = Dir()
+                    End If 'Eintrag <> . <> ..
+                    Eintrag = Dir()
                 Loop
 
                 'Rekursion eine Ebene tiefer, bis alle Unterordner i.O. sind
