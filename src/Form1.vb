@@ -155,7 +155,7 @@ Public Class Form1
     End Sub
 
     Private Sub txt_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txt.KeyPress
-        If Asc(e.KeyChar) = 27 Then
+        If Asc(e.KeyChar) = Keys.Escape Then
             Me.Close()
         End If
     End Sub
@@ -255,7 +255,7 @@ Public Class Form1
         Dim dateinummer As Integer
 
         Select Case Asc(e.KeyChar)
-            Case 13
+            Case Keys.Enter
                 ' The count check keeps the "no hits" entry from being copied.
                 If GefundeneOrdnerAnzahl > 0 AndAlso Lst.SelectedItem IsNot Nothing Then
                     Clip = Lst.SelectedItem
@@ -273,7 +273,7 @@ Public Class Form1
                 End If
                 ' Enter closes the form whether or not a path was copied.
                 Me.Close()
-            Case 27
+            Case Keys.Escape
                 Me.Close()
         End Select
     End Sub

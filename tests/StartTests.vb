@@ -41,7 +41,7 @@ Public Class StartTests
     Public Sub Esc_im_Suchfeld_schliesst()
         Dim frm As New Form1
         frm.Show()
-        Taste(frm.txt, ChrW(27))
+        Taste(frm.txt, ChrW(Keys.Escape))
         Assert.True(frm.IsDisposed)
     End Sub
 End Class

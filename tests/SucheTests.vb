@@ -61,7 +61,7 @@ Public Class SucheTests
         Dim frm = Suchen("BERICHT1.DOC", Vorher:="*")
         Assert.Equal({"C:\Daten\Bericht1.doc"}, frm.Lst.Items.Cast(Of String)())
         Assert.Equal(AGO & "1", frm.LblGefunden.Text)
-        Taste(frm.Lst, ChrW(27))
+        Taste(frm.Lst, ChrW(Keys.Escape))
         Assert.True(frm.IsDisposed)
     End Sub
 
@@ -72,7 +72,7 @@ Public Class SucheTests
                      frm.Lst.Items.Cast(Of String)())
         Assert.Equal(AGO & "4", frm.LblGefunden.Text)
         frm.Lst.SelectedIndex = 2
-        Taste(frm.Lst, ChrW(13))
+        Taste(frm.Lst, ChrW(Keys.Enter))
         Assert.True(frm.IsDisposed)
         Assert.Equal("C:\Daten\Alt\Bericht2.doc", Clipboard.GetText())
         Assert.Equal("C:\Daten\Alt\Bericht2.doc", IO.File.ReadAllText(Ablage))
@@ -96,7 +96,7 @@ Public Class SucheTests
         Assert.Equal({KTV}, frm.Lst.Items.Cast(Of String)())
         Assert.Equal(AGO & "0", frm.LblGefunden.Text)
         frm.Lst.SelectedIndex = 0
-        Taste(frm.Lst, ChrW(13))
+        Taste(frm.Lst, ChrW(Keys.Enter))
         Assert.True(frm.IsDisposed)
         Assert.False(IO.File.Exists(Ablage))
     End Sub
